@@ -221,6 +221,10 @@ Public Class mainForm
         End If
     End Sub
 
+    Private Sub exitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles exitButton.Click
+        Me.Close() ' closing runs FormClosing, which deletes the temp file
+    End Sub
+
     Private Sub MetroShell1_HelpButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MetroShell1.HelpButtonClick
         Process.Start("http://forum.example/index.cgi?board=storytext&action=display&thread=1411&page=1") '' go to help thread :)
     End Sub
