@@ -30,8 +30,12 @@ Module Helpers
     End Sub
 
     ' Makes a .msbt in a new folder with msbconv's XML-to-MSBT path, as a user would.
+    Function NewFolder() As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    End Function
+
     Function MakeMsbt() As String
-        Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim dir = NewFolder()
         File.WriteAllText(Path.Combine(dir, "sample.xml"), "<msbt endian=""big""><message label=""Greeting"">Hello there<control group=""0"" type=""3"" params=""0001"" /></message><message label=""Farewell"">Bye</message></msbt>")
         Assert.Equal(0, Msbconv("""" & Path.Combine(dir, "sample.xml") & """").ExitCode)
         Return Path.Combine(dir, "sample.msbt")
@@ -95,7 +99,7 @@ Public Class EditorTests
 
     <Fact>
     Sub OpenTextShowsItAsItIsAndLeavesSaveDisabled()
-        Dim dir = Path.GetDirectoryName(MakeMsbt())
+        Dim dir = NewFolder()
         File.WriteAllText(Path.Combine(dir, "notes.txt"), "plain <text>")
         File.WriteAllText(Path.Combine(dir, "upper.TXT"), "other casing")
         Using editor = ShowEditor()
@@ -205,7 +209,7 @@ Public Class EditorTests
 
     <Fact>
     Sub UpdateButtonComparesTheServersVersionFile()
-        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim folder = NewFolder()
         Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port
@@ -246,7 +250,7 @@ End Class
 Public Class MsbconvTests
     <Fact>
     Sub KeepsAttributesControlsAndLittleEndianThroughMsbt()
-        Dim dir = Path.GetDirectoryName(MakeMsbt())
+        Dim dir = NewFolder()
         Dim xml = "<msbt endian=""little"" slots=""3"" attributeSize=""2"">" & vbLf & "<message label=""One"" attributes=""0102"">A<control group=""4"" type=""5"" params=""0607"" />" & vbLf & "B</message>" & vbLf & "<message label=""Two"" attributes=""0304""></message>" & vbLf & "</msbt>"
         File.WriteAllText(Path.Combine(dir, "in.xml"), xml)
         Assert.Equal(0, Msbconv("""" & Path.Combine(dir, "in.xml") & """ """ & Path.Combine(dir, "out.msbt") & """").ExitCode)
@@ -260,7 +264,7 @@ Public Class MsbconvTests
 
     <Fact>
     Sub RefusesWhatItCannotReadWithNoOutput()
-        Dim dir = Path.GetDirectoryName(MakeMsbt())
+        Dim dir = NewFolder()
         For Each content In {"MsgStdBn and no more", "neither MSBT nor XML"}
             File.WriteAllText(Path.Combine(dir, "bad.msbt"), content)
             Dim run = Msbconv("""" & Path.Combine(dir, "bad.msbt") & """ """ & Path.Combine(dir, "out.xml") & """")
