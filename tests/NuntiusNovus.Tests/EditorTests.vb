@@ -29,11 +29,11 @@ Module Helpers
         timer.Start()
     End Sub
 
-    ' Makes a .msbt in a new folder with msbconv's XML-to-MSBT path, as a user would.
     Function NewFolder() As String
         Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     End Function
 
+    ' Makes a .msbt in a new folder with msbconv's XML-to-MSBT path, as a user would.
     Function MakeMsbt() As String
         Dim dir = NewFolder()
         File.WriteAllText(Path.Combine(dir, "sample.xml"), "<msbt endian=""big""><message label=""Greeting"">Hello there<control group=""0"" type=""3"" params=""0001"" /></message><message label=""Farewell"">Bye</message></msbt>")
@@ -62,8 +62,12 @@ Module Helpers
         Return Path.ChangeExtension(msbt, ".tmp")
     End Function
 
+    Function ShellStrip(editor As mainForm) As MenuStrip
+        Return AllControls(editor.MetroShell1).OfType(Of MenuStrip)().First()
+    End Function
+
     Function ShellButton(editor As mainForm, text As String) As ToolStripItem
-        Return AllControls(editor.MetroShell1).OfType(Of MenuStrip)().First().Items.Cast(Of ToolStripItem)().First(Function(item) item.Text = text)
+        Return ShellStrip(editor).Items.Cast(Of ToolStripItem)().First(Function(item) item.Text = text)
     End Function
 End Module
 
@@ -72,8 +76,7 @@ Public Class EditorTests
     Sub StartShowsTheEditor()
         Using editor = ShowEditor()
             Assert.Equal("msbtEditor v2.0", editor.Text)
-            Dim strip = AllControls(editor.MetroShell1).OfType(Of MenuStrip)().First()
-            Assert.Equal({"&ABOUT", "&EDIT", "&File", "HELP", "UPDATE"}, strip.Items.Cast(Of ToolStripItem)().Select(Function(item) item.Text).OrderBy(Function(text) text))
+            Assert.Equal({"&ABOUT", "&EDIT", "&File", "HELP", "UPDATE"}, ShellStrip(editor).Items.Cast(Of ToolStripItem)().Select(Function(item) item.Text).OrderBy(Function(text) text))
             Assert.True(editor.editBox.Visible)
             Assert.False(editor.MetroTabPanel2.Visible)
             Assert.Equal("", editor.editBox.Text)
