@@ -7,6 +7,9 @@ Module Runner
     Function Main() As Integer
         Dim passed = 0, failed = 0
         Dim finished As New ManualResetEvent(False)
+        ' Mono opens the X display with its first control. Opened from a test's thread, after the
+        ' tests before it had started processes, that failed now and then: it is opened here first.
+        Application.DoEvents()
         Using tests = AssemblyRunner.WithoutAppDomain(GetType(Runner).Assembly.Location)
             tests.OnTestPassed = Sub(info) passed += 1
             tests.OnTestFailed = Sub(info)
