@@ -27,6 +27,7 @@ Public Class mainForm
         filenamenoext = ""
         dir = ""
         xmlstring = ""
+        fileopen = False ' Save and Save As need a .msbt read again
     End Sub
 
 
@@ -118,9 +119,8 @@ Public Class mainForm
             dir = IO.Path.GetDirectoryName(ostring)
             Dim ext As String
             ext = IO.Path.GetExtension(ostring)
-            ' The extension match is case-sensitive. An extension in other casing matches no case
-            ' and loads nothing.
-            Select Case ext
+            ' The extension match ignores case, as the dialog's filter does.
+            Select Case ext.ToLower()
                 Case ".msbt"
                     readIt()
                 ' Text files are loaded as they are, with no colouring, and fileopen stays False.
@@ -212,11 +212,13 @@ Public Class mainForm
     End Sub
 
     Private Sub MetroAppButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MetroAppButton1.Click
-        ' Save is enabled or disabled each time the File menu opens, following fileopen.
+        ' Save and Save As are enabled or disabled each time the File menu opens, following fileopen.
         If fileopen = True Then
             saveButton.Enabled = True
+            saveasButton.Enabled = True
         Else
             saveButton.Enabled = False
+            saveasButton.Enabled = False
 
         End If
     End Sub

@@ -106,13 +106,14 @@ Public Class EditorTests
         File.WriteAllText(Path.Combine(dir, "notes.txt"), "plain <text>")
         File.WriteAllText(Path.Combine(dir, "upper.TXT"), "other casing")
         Using editor = ShowEditor()
+            OpenFile(editor, MakeMsbt())
             OpenFile(editor, Path.Combine(dir, "notes.txt"))
             Assert.Equal("plain <text>", editor.editBox.Text)
             editor.MetroAppButton1.ShowDropDown()
-            Assert.False(editor.saveButton.Enabled)
             editor.MetroAppButton1.HideDropDown()
+            Assert.False(editor.saveButton.Enabled)
             OpenFile(editor, Path.Combine(dir, "upper.TXT"))
-            Assert.Equal("plain <text>", editor.editBox.Text)
+            Assert.Equal("other casing", editor.editBox.Text)
         End Using
     End Sub
 
@@ -172,13 +173,16 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Sub OpeningTheFileMenuEnablesSaveWhenAnMsbtIsOpen()
+    Sub OpeningTheFileMenuEnablesSaveAndSaveAsWhenAnMsbtIsOpen()
         Using editor = ShowEditor()
+            editor.MetroAppButton1.ShowDropDown()
+            editor.MetroAppButton1.HideDropDown()
+            Assert.False(editor.saveasButton.Enabled)
             OpenFile(editor, MakeMsbt())
             Assert.False(editor.saveButton.Enabled)
             editor.MetroAppButton1.ShowDropDown()
-            Assert.True(editor.saveButton.Enabled)
             editor.MetroAppButton1.HideDropDown()
+            Assert.True(editor.saveButton.Enabled AndAlso editor.saveasButton.Enabled)
         End Using
     End Sub
 
