@@ -170,7 +170,11 @@ Public Class mainForm
         msbConv.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         msbConv.Start()
         msbConv.WaitForExit()
-        Me.Text = "msbtEditor v2.0 - .msbt file saved!"
+        If msbConv.ExitCode = 0 Then
+            Me.Text = "msbtEditor v2.0 - .msbt file saved!"
+        Else
+            Me.Text = "msbtEditor v2.0 - .msbt file could not be saved!"
+        End If
     End Sub
 
     Sub SaveMSBTAs()
@@ -183,7 +187,11 @@ Public Class mainForm
         msbConv.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         msbConv.Start()
         msbConv.WaitForExit()
-        Me.Text = "msbtEditor v2.0 - .msbt file saved!"
+        If msbConv.ExitCode = 0 Then
+            Me.Text = "msbtEditor v2.0 - .msbt file saved!"
+        Else
+            Me.Text = "msbtEditor v2.0 - .msbt file could not be saved!"
+        End If
     End Sub
 
     Private Sub saveasButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles saveasButton.Click
