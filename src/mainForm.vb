@@ -45,6 +45,10 @@ Public Class mainForm
         msbConv.Start()
         ' The form blocks until msbconv exits, because openXML reads the temp file straight after.
         msbConv.WaitForExit()
+        If msbConv.ExitCode <> 0 Then ' msbconv could not read it and wrote no temp file
+            Me.Text = "msbtEditor v2.0 - .msbt file could not be read!"
+            Exit Sub
+        End If
         Me.Text = "msbtEditor v2.0 - .msbt file read. Analyzing..."
         ' Despite its declared comment, xmlstring holds the temp file's path here, not its
         ' contents. openXML reads from this path and both save routines pass it to msbconv.
@@ -212,7 +216,7 @@ Public Class mainForm
 
             Else
                 filenamenoext = IO.Path.GetFileNameWithoutExtension(ostring)
-                dir = IO.Path.GetDirectoryName(ostring)
+                dir = IO.Path.GetDirectoryName(IO.Path.GetFullPath(ostring)) ' a relative path has no folder of its own
                 readIt()
             End If
         Else

@@ -87,7 +87,11 @@ Public Class EditorTests
     <Fact>
     Sub OpenMsbtShowsItsMessagesWithTagsColoured()
         Dim msbt = MakeMsbt()
+        Dim bad = Path.Combine(Path.GetDirectoryName(msbt), "bad.msbt")
+        File.WriteAllText(bad, "neither MSBT nor XML")
         Using editor = ShowEditor()
+            OpenFile(editor, bad)
+            Assert.Equal("msbtEditor v2.0 - .msbt file could not be read!", editor.Text)
             OpenFile(editor, msbt)
             Dim text = editor.editBox.Text
             Assert.Contains("label=""Greeting""", text)
@@ -121,7 +125,8 @@ Public Class EditorTests
     Sub CommandLineFileIsReadAtStart()
         Dim msbt = MakeMsbt()
         Dim deadline = Now.AddSeconds(60)
-        Using editor = Process.Start(Path.Combine(Application.StartupPath, "NuntiusNovus.exe"), """" & msbt & """")
+        ' The file is named as a user in its folder would, with no folder.
+        Using editor = Process.Start(New ProcessStartInfo(Path.Combine(Application.StartupPath, "NuntiusNovus.exe"), "sample.msbt") With {.UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(msbt)})
             Do Until File.Exists(TmpOf(msbt)) AndAlso File.ReadAllText(TmpOf(msbt)).Contains("label=""Farewell""")
                 Assert.True(Now < deadline, "the program wrote no .tmp for its argument")
                 Thread.Sleep(100)
