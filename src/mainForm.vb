@@ -262,6 +262,7 @@ Public Class mainForm
             Dim myResponse As HttpWebResponse = myRequest.GetResponse
             Dim myStream As StreamReader = New StreamReader(myResponse.GetResponseStream())
             Dim str As String = myStream.ReadToEnd()
+            myStream.Close() ' closes the response stream, which frees the connection
             Dim verString As String = Application.ProductVersion
             If str.Contains(verString) Then
                 MessageBox.Show("You are up-to-date!")
