@@ -208,7 +208,7 @@ Public Class mainForm
     End Sub
 #End Region ' msbconv is a program that converts msbt -> xml and vice versa.
 
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load 'when the form is loaded, this code scans for command line arguments.
+    Private Sub mainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load 'when the form is loaded, this code scans for command line arguments.
         If My.Application.CommandLineArgs.Count > 0 Then
             ostring = My.Application.CommandLineArgs(0).ToString
             ' An empty first argument is ignored.
