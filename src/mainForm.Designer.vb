@@ -30,7 +30,7 @@ Partial Class mainForm
         Me.MetroTabPanel2 = New DevComponents.DotNetBar.Metro.MetroTabPanel()
         Me.label = New DevComponents.DotNetBar.LabelX()
         Me.ReflectionImage1 = New DevComponents.DotNetBar.Controls.ReflectionImage()
-        Me.aboutLabal = New DevComponents.DotNetBar.Controls.ReflectionLabel()
+        Me.aboutLabel = New DevComponents.DotNetBar.Controls.ReflectionLabel()
         Me.MetroAppButton1 = New DevComponents.DotNetBar.Metro.MetroAppButton()
         Me.newButton = New DevComponents.DotNetBar.ButtonItem()
         Me.openButton = New DevComponents.DotNetBar.ButtonItem()
@@ -138,7 +138,7 @@ Partial Class mainForm
         Me.MetroTabPanel2.ColorSchemeStyle = DevComponents.DotNetBar.eDotNetBarStyle.Office2010
         Me.MetroTabPanel2.Controls.Add(Me.label)
         Me.MetroTabPanel2.Controls.Add(Me.ReflectionImage1)
-        Me.MetroTabPanel2.Controls.Add(Me.aboutLabal)
+        Me.MetroTabPanel2.Controls.Add(Me.aboutLabel)
         Me.MetroTabPanel2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MetroTabPanel2.Location = New System.Drawing.Point(0, 51)
         Me.MetroTabPanel2.Name = "MetroTabPanel2"
@@ -197,20 +197,20 @@ Partial Class mainForm
         Me.ReflectionImage1.Size = New System.Drawing.Size(353, 121)
         Me.ReflectionImage1.TabIndex = 2
         '
-        'aboutLabal
+        'aboutLabel
         '
-        Me.aboutLabal.BackColor = System.Drawing.Color.White
+        Me.aboutLabel.BackColor = System.Drawing.Color.White
         '
         '
         '
-        Me.aboutLabal.BackgroundStyle.Class = ""
-        Me.aboutLabal.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
-        Me.aboutLabal.ForeColor = System.Drawing.Color.Black
-        Me.aboutLabal.Location = New System.Drawing.Point(16, 265)
-        Me.aboutLabal.Name = "aboutLabal"
-        Me.aboutLabal.Size = New System.Drawing.Size(634, 124)
-        Me.aboutLabal.TabIndex = 1
-        Me.aboutLabal.Text = "<font size=""50""><font color=""#F59D56""><i>msbt</i></font><font color=""#BBB6AE"">Edi" & _
+        Me.aboutLabel.BackgroundStyle.Class = ""
+        Me.aboutLabel.BackgroundStyle.CornerType = DevComponents.DotNetBar.eCornerType.Square
+        Me.aboutLabel.ForeColor = System.Drawing.Color.Black
+        Me.aboutLabel.Location = New System.Drawing.Point(16, 265)
+        Me.aboutLabel.Name = "aboutLabel"
+        Me.aboutLabel.Size = New System.Drawing.Size(634, 124)
+        Me.aboutLabel.TabIndex = 1
+        Me.aboutLabel.Text = "<font size=""50""><font color=""#F59D56""><i>msbt</i></font><font color=""#BBB6AE"">Edi" & _
             "tor</font></font>"
         '
         'MetroAppButton1
@@ -343,7 +343,7 @@ Partial Class mainForm
     Friend WithEvents exitButton As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents label As DevComponents.DotNetBar.LabelX
     Friend WithEvents ReflectionImage1 As DevComponents.DotNetBar.Controls.ReflectionImage
-    Friend WithEvents aboutLabal As DevComponents.DotNetBar.Controls.ReflectionLabel
+    Friend WithEvents aboutLabel As DevComponents.DotNetBar.Controls.ReflectionLabel
     Friend WithEvents LabelItem1 As DevComponents.DotNetBar.LabelItem
 
 End Class

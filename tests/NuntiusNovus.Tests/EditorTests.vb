@@ -213,7 +213,7 @@ Public Class EditorTests
         Using editor = ShowEditor()
             editor.MetroTabItem2.PerformClick()
             Assert.True(editor.label.Visible AndAlso editor.ReflectionImage1.Visible)
-            Assert.Equal("msbtEditor", editor.aboutLabal.Text)
+            Assert.Equal("msbtEditor", editor.aboutLabel.Text)
             Assert.False(editor.editBox.Visible)
             editor.MetroTabItem1.PerformClick()
             Assert.True(editor.editBox.Visible)
