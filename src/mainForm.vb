@@ -12,7 +12,7 @@ Public Class mainForm
     Dim dir As String 'the parent folder of the file
     Dim appPath As String = Application.StartupPath() 'starting directory of this program
     Dim fileopen As Boolean = False 'boolean that holds whether or not a file is opened.
-    Public xmlstring As String 'all of the msbt's contents in a single string
+    Public xmlfile As String 'the path of the temp file that holds the msbt as xml
 
     Public Sub ClearVariables() 'when the next file is opened or a new file is created, this code clears all of the variables used with the files during saving and opening.
         Try
@@ -26,7 +26,7 @@ Public Class mainForm
         filename = ""
         filenamenoext = ""
         dir = ""
-        xmlstring = ""
+        xmlfile = ""
         fileopen = False ' Save and Save As need a .msbt read again
     End Sub
 
@@ -50,19 +50,18 @@ Public Class mainForm
             Exit Sub
         End If
         Me.Text = "msbtEditor v2.0 - .msbt file read. Analyzing..."
-        ' Despite its declared comment, xmlstring holds the temp file's path here, not its
-        ' contents. openXML reads from this path and both save routines pass it to msbconv.
-        xmlstring = dir & "\" & filenamenoext & ".tmp"
+        ' openXML reads from this path and both save routines pass it to msbconv.
+        xmlfile = dir & "\" & filenamenoext & ".tmp"
         ' Save writes the edited text back over this same temp file before converting, so the temp
         ' file is both the output of reading and the input of saving.
-        tmpfile = xmlstring
+        tmpfile = xmlfile
         fileopen = True
         openXML()
         Me.Text = "msbtEditor v2.0 - .msbt syntaxes applied. Done!"
     End Sub
 
     Public Sub openXML()
-        editBox.Text = My.Computer.FileSystem.ReadAllText(xmlstring)
+        editBox.Text = My.Computer.FileSystem.ReadAllText(xmlfile)
         editBox.SelectAll()
         editBox.SelectionColor = Color.Black
         Dim tagStart As Integer
@@ -163,14 +162,14 @@ Public Class mainForm
     End Sub
 
     Public Sub SaveMSBT()
-        ' This needs a .msbt to have been read first, since tmpfile and xmlstring are set only in
+        ' This needs a .msbt to have been read first, since tmpfile and xmlfile are set only in
         ' readIt.
         Dim tmpwriter As New StreamWriter(tmpfile, False)
         tmpwriter.Write(editBox.Text)
         tmpwriter.Close()
         msbConv.StartInfo.FileName = appPath & "\res\msbconv.exe"
         ' Only the temp file is passed, so the output location is left to msbconv.
-        msbConv.StartInfo.Arguments = """" & xmlstring & """"
+        msbConv.StartInfo.Arguments = """" & xmlfile & """"
         msbConv.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         msbConv.Start()
         msbConv.WaitForExit()
@@ -187,7 +186,7 @@ Public Class mainForm
         tmpwriter.Close() 'writes current editbox text to the temp file
         msbConv.StartInfo.FileName = appPath & "\res\msbconv.exe" ' starts msbconv
         ' The second argument is the path chosen in the Save As dialog.
-        msbConv.StartInfo.Arguments = """" & xmlstring & """" & " " & """" & savestring & """" 'args to convert xml -> msbt with savestring path
+        msbConv.StartInfo.Arguments = """" & xmlfile & """" & " " & """" & savestring & """" 'args to convert xml -> msbt with savestring path
         msbConv.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         msbConv.Start()
         msbConv.WaitForExit()
