@@ -209,7 +209,7 @@ Public Class mainForm
 
     Private Sub mainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load 'when the form is loaded, this code scans for command line arguments.
         If My.Application.CommandLineArgs.Count > 0 Then
-            ostring = My.Application.CommandLineArgs(0).ToString
+            ostring = My.Application.CommandLineArgs(0)
             ' An empty first argument is ignored.
             If ostring = "" Then
 
